@@ -110,7 +110,7 @@ Public Class Form1
         Try
 
             'パラメータ設定
-            strURL = "https://www.ninsho-service.example/hos/NinshoInstall.aspx"
+            strURL = My.Settings.NinshoInstallURL
 
             PostData = Str(intKey) & ","
             PostData = PostData & objB.EncryptText(txt_ログイン.Text) & ","

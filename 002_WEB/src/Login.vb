@@ -162,7 +162,7 @@ Public Class Login
         'Aspデータ作成
         Try
 
-            sUrl = "https://www.vendor-auth.example/hos/Ninsho_Kenje.aspx"
+            sUrl = My.Settings.NinshoKenjeURL
             sBuf = Str(iRnd) & ","
             sBuf = sBuf & oBaycryp.EncryptText(txt_ログイン.Text) & ","
             sBuf = sBuf & oBaycryp.EncryptText(Me.txt_パスワード.Text) & ","
