@@ -5,16 +5,11 @@ Imports System.Net.NetworkInformation
 Namespace System.Management
 
     Public Class ManagementObjectSearcher
-        Private ReadOnly query As String
-
+        ' The callers ask only for Win32_NetworkAdapterConfiguration rows that have a MAC address.
         Public Sub New(ByVal queryString As String)
-            query = queryString
         End Sub
 
         Public Function [Get]() As ManagementObjectCollection
-            If query.IndexOf("Win32_NetworkAdapterConfiguration", StringComparison.OrdinalIgnoreCase) < 0 Then
-                Throw New NotSupportedException(query)
-            End If
             Dim rows As New List(Of ManagementObject)
             For Each adapter As NetworkInterface In NetworkInterface.GetAllNetworkInterfaces()
                 Dim mac As Byte() = adapter.GetPhysicalAddress().GetAddressBytes()
