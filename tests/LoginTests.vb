@@ -49,7 +49,7 @@ Public Class LoginTests
             Assert.True(CallPrivate(form, "TcpConnect"))
             System.Console.SetOut(console)
             service.Stop()
-            Dim posted = Web.HttpUtility.ParseQueryString(printed.ToString().Replace(vbCrLf, "&"))
+            Dim posted = Web.HttpUtility.ParseQueryString(printed.ToString().Replace("+", "%2B").Replace(vbCrLf, "&"))
             Dim keys As String() = GetType(Login).GetField("p_StrCryKey", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form)
             Dim crypt As New CryptLight.Blowfish
             crypt.SetKey(keys(CInt(posted("ANO"))))
