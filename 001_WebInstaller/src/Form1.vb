@@ -98,7 +98,7 @@ Public Class Form1
         '送信文字列
         Dim PostData As String
 
-        Dim wc As System.Net.WebClient
+        Dim wc As System.Net.WebClient = Nothing
         Dim NVC As System.Collections.Specialized.NameValueCollection
         Dim resData As Byte()
         Dim txtData As String ' 応答した文字列
@@ -124,7 +124,6 @@ Public Class Form1
             NVC.Add("xml1", PostData)
             'データ送信と応答データの受信
             resData = wc.UploadValues(strURL, NVC)
-            wc.Dispose()
 
             ' 応答文字列を取得(UTF-8で文字列に変換する)
             txtData = System.Text.Encoding.UTF8.GetString(resData)
@@ -176,7 +175,7 @@ Public Class Form1
 
         Catch ex As Exception
 
-            If Err.Number = -2147012889 Then
+            If TypeOf ex Is WebException AndAlso CType(ex, WebException).Status = WebExceptionStatus.NameResolutionFailure Then
                 '「サーバーがみつかりません」
                 MakeLog("NinshoInstallVB.log", "認証失敗:サーバーがみつかりません。")
                 MsgBox("サーバーがみつかりませんでした。", MsgBoxStyle.Critical, "WEB認証")
@@ -187,6 +186,8 @@ Public Class Form1
             MakeLog("NinshoInstallVB.log", "認証失敗:ASP起動Error")
             MsgBox("ASP起動エラー", MsgBoxStyle.OkOnly)
 
+        Finally
+            If Not wc Is Nothing Then wc.Dispose()
         End Try
 
         If blnInstall = False Then
@@ -237,6 +238,7 @@ Public Class Form1
         On Error GoTo Err_Handler
 
         Dim strSQL As String
+        Dim intRetry As Integer
 
         '管理マスター取得
         strSQL = ""
@@ -256,7 +258,8 @@ Public Class Form1
 
 Err_Handler:
 
-        If Err.Description = "時間切れになりました。" Then
+        If Err.Description = "時間切れになりました。" And intRetry < 3 Then
+            intRetry = intRetry + 1
             Resume
         End If
 

@@ -159,6 +159,7 @@ Public Class Login
 
         oBaycryp.SetKey(p_StrCryKey(iRnd))                     'キー設定
 
+        Dim wc As WebClient = Nothing
         'Aspデータ作成
         Try
 
@@ -170,7 +171,6 @@ Public Class Login
             sBuf = sBuf & oBaycryp.EncryptText(MacAddr)
 
             Dim vPostDataBAry As Byte()
-            Dim wc As WebClient
             Dim vReqHD As System.Collections.Specialized.NameValueCollection
 
             wc = New System.Net.WebClient
@@ -178,7 +178,6 @@ Public Class Login
             vReqHD = New System.Collections.Specialized.NameValueCollection
             vReqHD.Add("xml1", sBuf)
             vPostDataBAry = wc.UploadValues(sUrl, vReqHD)
-            wc.Dispose()
             HTML = System.Text.Encoding.UTF8.GetString(vPostDataBAry)
 
             'ログ書き込み！
@@ -248,7 +247,7 @@ Public Class Login
             End Select
 
         Catch ex As Exception    '※
-            If Err.Number = &H80072EE7 Then
+            If TypeOf ex Is WebException AndAlso CType(ex, WebException).Status = WebExceptionStatus.NameResolutionFailure Then
                 Call MakeLog("WebNinshoVB.log", "認証失敗:サーバーがみつかりません。")
                 MsgBox("サーバーがみつかりませんでした。", MsgBoxStyle.Critical, "WEB認証")
                 Exit Function
@@ -257,6 +256,8 @@ Public Class Login
                 MsgBox("ASP起動エラー")
                 Exit Function
             End If
+        Finally
+            If Not wc Is Nothing Then wc.Dispose()
         End Try
 
         '------------------------------
@@ -277,7 +278,7 @@ Public Class Login
 
         Try
 
-            Dim header As Object = "Content-Type: application/x-www-form-urlencoded" & vbLf & vbCr
+            Dim header As Object = "Content-Type: application/x-www-form-urlencoded" & vbCrLf
             Dim postdata As Object = System.Text.Encoding.UTF8.GetBytes(sBuf)
 
             oIe = New SHDocVw.InternetExplorer
@@ -385,6 +386,8 @@ Public Class Login
             lbl_サーバー.Text = "正常接続"
         Catch ex As Exception
             lbl_サーバー.Text = "未接続"
+        Finally
+            oTCP.Close()
         End Try
 
 
