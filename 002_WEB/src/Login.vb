@@ -70,7 +70,7 @@ Public Class Login
     '-------------------------------------------------------------------------------
     '・ログインボタンクリック
     '-------------------------------------------------------------------------------
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btm_ログイン.Click
+    Private Sub btm_ログイン_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btm_ログイン.Click
         Dim ret As Boolean
 
         '------------------------
