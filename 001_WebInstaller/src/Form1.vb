@@ -346,12 +346,12 @@ Err_Handler:
 
                 MacAddr = CStr(mo("MacAddress"))
 
-                Dim sstr4() As String
+                Dim strIPAddr() As String
                 Dim str As String
 
                 'IPアドレス
-                sstr4 = mo("IPAddress")
-                For Each str In sstr4
+                strIPAddr = mo("IPAddress")
+                For Each str In strIPAddr
                     ' IPアドレス=str
                     Exit For
                 Next
