@@ -133,7 +133,7 @@ Public Class Login
     '-------------------------------------------------------------------------------
     Private Function TcpConnect() As Boolean    'TcpConnectはbooleanを返す
 
-        Dim oBaycryp As Object          '暗号オブジェクト
+        Dim oBlowfish As Object         '暗号オブジェクト
         Dim sUrl As String              '送信URL
         Dim sBuf As String              '送信バッファ
         Dim oIe As SHDocVw.InternetExplorer
@@ -155,9 +155,9 @@ Public Class Login
         '------------------------------
 
         'オブジェクト生成 暗号 
-        oBaycryp = CreateObject("CryptLight.Blowfish")
+        oBlowfish = CreateObject("CryptLight.Blowfish")
 
-        oBaycryp.SetKey(p_StrCryKey(iRnd))                     'キー設定
+        oBlowfish.SetKey(p_StrCryKey(iRnd))                     'キー設定
 
         Dim wc As WebClient = Nothing
         'Aspデータ作成
@@ -165,10 +165,10 @@ Public Class Login
 
             sUrl = My.Settings.NinshoKenjeURL
             sBuf = Str(iRnd) & ","
-            sBuf = sBuf & oBaycryp.EncryptText(txt_ログイン.Text) & ","
-            sBuf = sBuf & oBaycryp.EncryptText(Me.txt_パスワード.Text) & ","
-            sBuf = sBuf & oBaycryp.EncryptText(sSerial) & ","
-            sBuf = sBuf & oBaycryp.EncryptText(MacAddr)
+            sBuf = sBuf & oBlowfish.EncryptText(txt_ログイン.Text) & ","
+            sBuf = sBuf & oBlowfish.EncryptText(Me.txt_パスワード.Text) & ","
+            sBuf = sBuf & oBlowfish.EncryptText(sSerial) & ","
+            sBuf = sBuf & oBlowfish.EncryptText(MacAddr)
 
             Dim vPostDataBAry As Byte()
             Dim vReqHD As System.Collections.Specialized.NameValueCollection
@@ -266,8 +266,8 @@ Public Class Login
         '------------------------------
 
         'HTTPヘッダー作成
-        sBuf = "id=" & System.Web.HttpUtility.UrlEncode(oBaycryp.EncryptText(Me.txt_ログイン.Text)) & "&"
-        sBuf = sBuf & "password=" & System.Web.HttpUtility.UrlEncode(oBaycryp.EncryptText(Me.txt_パスワード.Text)) & "&"
+        sBuf = "id=" & System.Web.HttpUtility.UrlEncode(oBlowfish.EncryptText(Me.txt_ログイン.Text)) & "&"
+        sBuf = sBuf & "password=" & System.Web.HttpUtility.UrlEncode(oBlowfish.EncryptText(Me.txt_パスワード.Text)) & "&"
         sBuf = sBuf & "WEBNINFLG=1&"
 
         sBuf = sBuf & "ANO=" & Trim(Str(iRnd)) & "&"
@@ -285,7 +285,7 @@ Public Class Login
 
             oIe.Visible = True
 
-            sRet = oBaycryp.DecryptText(Mid(HTML, 3))
+            sRet = oBlowfish.DecryptText(Mid(HTML, 3))
 
             oIe.Navigate2(sRet, , , postdata, header)
 
