@@ -170,15 +170,15 @@ Public Class Login
             sBuf = sBuf & oBlowfish.EncryptText(sSerial) & ","
             sBuf = sBuf & oBlowfish.EncryptText(MacAddr)
 
-            Dim vPostDataBAry As Byte()
-            Dim vReqHD As System.Collections.Specialized.NameValueCollection
+            Dim vResDataBAry As Byte()
+            Dim vPostValues As System.Collections.Specialized.NameValueCollection
 
             wc = New System.Net.WebClient
 
-            vReqHD = New System.Collections.Specialized.NameValueCollection
-            vReqHD.Add("xml1", sBuf)
-            vPostDataBAry = wc.UploadValues(sUrl, vReqHD)
-            HTML = System.Text.Encoding.UTF8.GetString(vPostDataBAry)
+            vPostValues = New System.Collections.Specialized.NameValueCollection
+            vPostValues.Add("xml1", sBuf)
+            vResDataBAry = wc.UploadValues(sUrl, vPostValues)
+            HTML = System.Text.Encoding.UTF8.GetString(vResDataBAry)
 
             'ログ書き込み！
             Call MakeLog("WebNinshoVB.log", "ASP送信")
