@@ -411,14 +411,14 @@ Public Class Login
     Private Function MakeLog(ByVal strFileName As String, ByVal strLog As String) As Boolean
 
         '初期処理
-        Const cPath_X As String = "\"
+        Const cPathSeparator As String = "\"
 
         Try
             '''' set the file name and file path
 
 
             Dim strPath As String = Application.StartupPath
-            strPath = strPath & cPath_X & strFileName
+            strPath = strPath & cPathSeparator & strFileName
 
             Dim sw As New StreamWriter(strPath, True, System.Text.Encoding.GetEncoding("Shift-JIS"))
 
