@@ -32,7 +32,7 @@ Partial Class Login
         Me.Tool2 = New System.Windows.Forms.ToolStripStatusLabel
         Me.Tool1 = New System.Windows.Forms.ToolStripStatusLabel
         Me.MenuStrip1 = New System.Windows.Forms.MenuStrip
-        Me.バージョン情報ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.メニューToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ユーザーHPToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.リモート接続ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.バージョン情報ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem
@@ -137,19 +137,19 @@ Partial Class Login
         '
         'MenuStrip1
         '
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.バージョン情報ToolStripMenuItem})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.メニューToolStripMenuItem})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(233, 24)
         Me.MenuStrip1.TabIndex = 17
         Me.MenuStrip1.Text = "MenuStrip1"
         '
-        'バージョン情報ToolStripMenuItem
+        'メニューToolStripMenuItem
         '
-        Me.バージョン情報ToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ユーザーHPToolStripMenuItem, Me.リモート接続ToolStripMenuItem, Me.バージョン情報ToolStripMenuItem1})
-        Me.バージョン情報ToolStripMenuItem.Name = "バージョン情報ToolStripMenuItem"
-        Me.バージョン情報ToolStripMenuItem.Size = New System.Drawing.Size(52, 20)
-        Me.バージョン情報ToolStripMenuItem.Text = "メニュー"
+        Me.メニューToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ユーザーHPToolStripMenuItem, Me.リモート接続ToolStripMenuItem, Me.バージョン情報ToolStripMenuItem1})
+        Me.メニューToolStripMenuItem.Name = "メニューToolStripMenuItem"
+        Me.メニューToolStripMenuItem.Size = New System.Drawing.Size(52, 20)
+        Me.メニューToolStripMenuItem.Text = "メニュー"
         '
         'ユーザーHPToolStripMenuItem
         '
@@ -287,7 +287,7 @@ Partial Class Login
     Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
     Friend WithEvents Tool1 As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
-    Friend WithEvents バージョン情報ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents メニューToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents バージョン情報ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents lblGetBytes As System.Windows.Forms.Label

@@ -470,7 +470,7 @@ Public Class Login
         Process.Start("http://www.user-site.example")
     End Sub
 
-    Private Sub バージョン情報ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles バージョン情報ToolStripMenuItem.Click
+    Private Sub メニューToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles メニューToolStripMenuItem.Click
 
     End Sub
 End Class
