@@ -29,7 +29,7 @@ Public Class LoginTests
     <Fact>
     Public Sub VersionMenuShowsAboutBox()
         Using form = OpenLogin()
-            Dim about = CloseModal(Sub() form.バージョン情報ToolStripMenuItem1.PerformClick())
+            Dim about = CloseModal(Sub() form.バージョン情報ToolStripMenuItem.PerformClick())
             Assert.Contains("WEB認証", about)
         End Using
     End Sub

@@ -35,7 +35,7 @@ Partial Class Login
         Me.メニューToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ユーザーHPToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.リモート接続ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.バージョン情報ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem
+        Me.バージョン情報ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
         Me.lbl_サーバー = New System.Windows.Forms.Label
         Me.Label = New System.Windows.Forms.Label
@@ -146,7 +146,7 @@ Partial Class Login
         '
         'メニューToolStripMenuItem
         '
-        Me.メニューToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ユーザーHPToolStripMenuItem, Me.リモート接続ToolStripMenuItem, Me.バージョン情報ToolStripMenuItem1})
+        Me.メニューToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ユーザーHPToolStripMenuItem, Me.リモート接続ToolStripMenuItem, Me.バージョン情報ToolStripMenuItem})
         Me.メニューToolStripMenuItem.Name = "メニューToolStripMenuItem"
         Me.メニューToolStripMenuItem.Size = New System.Drawing.Size(52, 20)
         Me.メニューToolStripMenuItem.Text = "メニュー"
@@ -163,11 +163,11 @@ Partial Class Login
         Me.リモート接続ToolStripMenuItem.Size = New System.Drawing.Size(139, 22)
         Me.リモート接続ToolStripMenuItem.Text = "リモート接続"
         '
-        'バージョン情報ToolStripMenuItem1
+        'バージョン情報ToolStripMenuItem
         '
-        Me.バージョン情報ToolStripMenuItem1.Name = "バージョン情報ToolStripMenuItem1"
-        Me.バージョン情報ToolStripMenuItem1.Size = New System.Drawing.Size(139, 22)
-        Me.バージョン情報ToolStripMenuItem1.Text = "バージョン情報"
+        Me.バージョン情報ToolStripMenuItem.Name = "バージョン情報ToolStripMenuItem"
+        Me.バージョン情報ToolStripMenuItem.Size = New System.Drawing.Size(139, 22)
+        Me.バージョン情報ToolStripMenuItem.Text = "バージョン情報"
         '
         'GroupBox1
         '
@@ -288,7 +288,7 @@ Partial Class Login
     Friend WithEvents Tool1 As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
     Friend WithEvents メニューToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents バージョン情報ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents バージョン情報ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents lblGetBytes As System.Windows.Forms.Label
     Friend WithEvents lbl_サーバー As System.Windows.Forms.Label
