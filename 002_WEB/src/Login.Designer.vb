@@ -42,7 +42,7 @@ Partial Class Login
         Me.lbl_IE = New System.Windows.Forms.Label
         Me.Label4 = New System.Windows.Forms.Label
         Me.lbl_LAN = New System.Windows.Forms.Label
-        Me.lblGetBytes = New System.Windows.Forms.Label
+        Me.Label3 = New System.Windows.Forms.Label
         Me.Timer = New System.Windows.Forms.Timer(Me.components)
         Me.StatusStrip1.SuspendLayout()
         Me.MenuStrip1.SuspendLayout()
@@ -176,7 +176,7 @@ Partial Class Login
         Me.GroupBox1.Controls.Add(Me.lbl_IE)
         Me.GroupBox1.Controls.Add(Me.Label4)
         Me.GroupBox1.Controls.Add(Me.lbl_LAN)
-        Me.GroupBox1.Controls.Add(Me.lblGetBytes)
+        Me.GroupBox1.Controls.Add(Me.Label3)
         Me.GroupBox1.Location = New System.Drawing.Point(12, 37)
         Me.GroupBox1.Name = "GroupBox1"
         Me.GroupBox1.Size = New System.Drawing.Size(201, 79)
@@ -233,14 +233,14 @@ Partial Class Login
         Me.lbl_LAN.Text = "未接続"
         Me.lbl_LAN.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
-        'lblGetBytes
+        'Label3
         '
-        Me.lblGetBytes.Location = New System.Drawing.Point(5, 15)
-        Me.lblGetBytes.Name = "lblGetBytes"
-        Me.lblGetBytes.Size = New System.Drawing.Size(80, 18)
-        Me.lblGetBytes.TabIndex = 1
-        Me.lblGetBytes.Text = "LAN接続"
-        Me.lblGetBytes.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.Label3.Location = New System.Drawing.Point(5, 15)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(80, 18)
+        Me.Label3.TabIndex = 1
+        Me.Label3.Text = "LAN接続"
+        Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'Timer
         '
@@ -290,7 +290,7 @@ Partial Class Login
     Friend WithEvents メニューToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents バージョン情報ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
-    Friend WithEvents lblGetBytes As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents lbl_サーバー As System.Windows.Forms.Label
     Friend WithEvents Label As System.Windows.Forms.Label
     Friend WithEvents lbl_IE As System.Windows.Forms.Label
